@@ -1,5 +1,5 @@
 ' Stand-in for the CAD system's macro host, which is not to be had here: the base class, attribute and
-' argument contract that a macro is built against.
+' argument contract that a macro is built against, and the program that loads and runs a macro.
 
 Namespace SolidWorks
     ''' <summary>
@@ -71,3 +71,44 @@ Namespace System.AddIn.Contract.Collections
         ReadOnly Property Arguments() As Object()
     End Interface
 End Namespace
+
+''' <summary>
+''' mono MacroHost.exe MACRO.dll [part|assembly|drawing]: opens a new document of that type, or none,
+''' runs the macro on it, then prints the document's configuration names, one a line.
+''' </summary>
+Public Module Host
+    Public Sub Main(ByVal args As String())
+        Dim swApp As New SldWorks
+        If args.Length > 1 Then
+            swApp.ActiveDoc = New ModelDoc2(Array.IndexOf({"part", "assembly", "drawing"}, args(1)) + 1)
+        End If
+        Run(args(0), swApp)
+        If swApp.ActiveDoc IsNot Nothing Then
+            For Each name As String In swApp.ActiveDoc.ConfigurationNames
+                Console.WriteLine(name)
+            Next
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Loads the macro from its DLL, creates the class marked with EntryPointAttribute with swApp as its
+    ''' argument, and drives it from startup to shutdown.
+    ''' </summary>
+    Public Sub Run(ByVal macroPath As String, ByVal swApp As SldWorks)
+        Dim entry As Type = Reflection.Assembly.LoadFrom(macroPath).GetTypes().First(Function(t) t.IsDefined(GetType(EntryPointAttribute), False))
+        Dim macro As OuterDispProxy = Activator.CreateInstance(entry, New HostArguments(swApp))
+        macro.OnStartup()
+        macro.FinishInitialization()
+        macro.OnShutdown()
+    End Sub
+
+    Private Class HostArguments
+        Implements IRemoteArgumentArrayContract
+
+        Public ReadOnly Property Arguments() As Object() Implements IRemoteArgumentArrayContract.Arguments
+
+        Public Sub New(ByVal ParamArray arguments As Object())
+            Me.Arguments = arguments
+        End Sub
+    End Class
+End Module
