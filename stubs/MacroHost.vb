@@ -54,7 +54,6 @@ Namespace Microsoft.VisualStudio.Tools.Applications.Contract
     ''' <summary>
     ''' Marks the macro's entry class.
     ''' </summary>
-    <AttributeUsage(AttributeTargets.Class)> _
     Public NotInheritable Class EntryPointAttribute
         Inherits Attribute
 

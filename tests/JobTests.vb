@@ -21,17 +21,16 @@ Public Class JobTests
         Dim top As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault()
         If top Is Nothing Then
             Return
-        ElseIf top.Text <> "Configuration Builder" OrElse shown.Contains(top.Text) Then
-            If top.Text <> "Configuration Builder" Then shown.Add(top.Text)
-            top.Close()
-        Else
-            shown.Add(top.Text)
+        ElseIf top.Text = "Configuration Builder" AndAlso Not shown.Contains(top.Text) Then
             For Each name As String In names
                 top.Controls.OfType(Of DataGridView)().Single().Rows.Add(name)
             Next
             Dim button As Button = top.Controls.OfType(Of Button)().Single()
             top.BeginInvoke(New MethodInvoker(AddressOf button.PerformClick))
+        Else
+            top.Close()
         End If
+        If Not shown.Contains(top.Text) Then shown.Add(top.Text)
     End Sub
 
     <Fact>
