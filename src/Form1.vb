@@ -17,7 +17,10 @@ Public Class Form1
         Dim swModel As ModelDoc2 = swApp.ActiveDoc
 
         For Each r As DataGridViewRow In dgvConfig.Rows
-            swModel.AddConfiguration2(CStr(r.Cells(0).Value), "", "", True, False, False, True, 256)
+            ' The grid's blank new-entry row holds no name, so it adds no configuration.
+            If Not r.IsNewRow Then
+                swModel.AddConfiguration2(CStr(r.Cells(0).Value), "", "", True, False, False, True, 256)
+            End If
         Next r
 
         MessageBox.Show(

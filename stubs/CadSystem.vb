@@ -29,11 +29,11 @@ Namespace SolidWorks.Interop.sldworks
         End Function
 
         ''' <summary>
-        ''' Adds a configuration of that name and returns the name; a name that is empty or already
-        ''' there is refused with Nothing. The other arguments are not kept.
+        ''' Adds a configuration of that name and returns the name; a name already there is refused
+        ''' with Nothing. The other arguments are not kept.
         ''' </summary>
         Public Function AddConfiguration2(ByVal name As String, ByVal comment As String, ByVal alternateName As String, ByVal suppressByDefault As Boolean, ByVal hideInBom As Boolean, ByVal minFeatureManager As Boolean, ByVal inheritProperties As Boolean, ByVal options As Integer) As String
-            If String.IsNullOrEmpty(name) OrElse ConfigurationNames.Contains(name) Then
+            If ConfigurationNames.Contains(name) Then
                 Return Nothing
             End If
             ConfigurationNames.Add(name)
