@@ -20,15 +20,15 @@ Partial Friend NotInheritable Class MySettings
                 ' The second check inside the lock makes two threads that both passed the
                 ' first check create only one instance.
                 Global.System.Threading.Monitor.Enter(m_SyncObject)
-                If m_Value Is Nothing Then
-                    Try
-                        ' The lock is released in Finally, so it is freed even if the
-                        ' constructor throws.
+                Try
+                    If m_Value Is Nothing Then
                         m_Value = New MySettings()
-                    Finally
-                        Global.System.Threading.Monitor.Exit(m_SyncObject)
-                    End Try
-                End If
+                    End If
+                Finally
+                    ' The lock is released in Finally, so it is freed on both paths and even if
+                    ' the constructor throws.
+                    Global.System.Threading.Monitor.Exit(m_SyncObject)
+                End Try
             End If
             Return m_Value
         End Get
