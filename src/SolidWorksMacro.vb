@@ -165,17 +165,20 @@ Public NotInheritable Class SolidWorksMacro
     Private Function GetParentProcess(ByVal childProc As Process) As Process
         Dim ID = childProc.Id
         Dim WmiQueryString As String = "Select * from Win32_Process where ProcessID=" + ID.ToString
-        Dim Searcher As New ManagementObjectSearcher(New WqlObjectQuery(WmiQueryString))
-        If Searcher Is Nothing Then
-            Return Nothing
-        End If
-
-        For Each mgObject As ManagementObject In Searcher.Get()
-            Dim parentPid As Integer = 0
-            If Int32.TryParse(mgObject.GetPropertyValue("ParentProcessId").ToString(), parentPid) Then
-                Return Process.GetProcessById(parentPid)
+        Using Searcher As New ManagementObjectSearcher(New WqlObjectQuery(WmiQueryString))
+            If Searcher Is Nothing Then
+                Return Nothing
             End If
-        Next
+
+            Using results As ManagementObjectCollection = Searcher.Get()
+                For Each mgObject As ManagementObject In results
+                    Dim parentPid As Integer = 0
+                    If Int32.TryParse(mgObject.GetPropertyValue("ParentProcessId").ToString(), parentPid) Then
+                        Return Process.GetProcessById(parentPid)
+                    End If
+                Next
+            End Using
+        End Using
         Return Nothing
 
     End Function
