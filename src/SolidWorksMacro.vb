@@ -109,7 +109,7 @@ Public NotInheritable Class SolidWorksMacro
                 Try
                     ' Setup and cleanup failures only go to debug output, so main still runs and
                     ' cleanup is still attempted.
-                    Me.LannoDexetup()
+                    Me.SwMacroSetup()
                 Catch ex As Exception
                     Debug.WriteLine(ex.ToString())
                 End Try

@@ -38,7 +38,7 @@ Namespace SolidWorks
         End Function
 
         ' The host's setup and cleanup around the macro's main; this host has nothing to set up.
-        Protected Sub LannoDexetup()
+        Protected Sub SwMacroSetup()
         End Sub
 
         Protected Sub SwMacroCleanup()
