@@ -95,15 +95,15 @@ Public NotInheritable Class SolidWorksMacro
     ''' </summary>
     Private Sub SolidWorksMacro_Startup(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Startup
         ' Handles addin Startup, this is a starting place for your tasks during startup
-        Dim hookFound As Boolean = False
+        Dim appReadFailed As Boolean = False
         Try
             Me.swApp = Me.SolidWorksApplication
         Catch ex As Exception
-            ' hookFound is True when the host application cannot be read; that path looks
+            ' appReadFailed is True when the host application cannot be read; that path looks
             ' SolidWorks up through the running object table instead.
-            hookFound = True
+            appReadFailed = True
         End Try
-        If hookFound = False Then
+        If appReadFailed = False Then
             Dim xcmResults As SolidWorks.RunMacroResult = RunMacro()
             If xcmResults = SolidWorks.RunMacroResult.RunMacroOK Then
                 Try
