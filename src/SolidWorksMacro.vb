@@ -104,8 +104,7 @@ Public NotInheritable Class SolidWorksMacro
             appReadFailed = True
         End Try
         If appReadFailed = False Then
-            Dim xcmResults As SolidWorks.RunMacroResult = RunMacro()
-            If xcmResults = SolidWorks.RunMacroResult.RunMacroOK Then
+            If RunMacro() = SolidWorks.RunMacroResult.RunMacroOK Then
                 Try
                     ' Setup and cleanup failures only go to debug output, so main still runs and
                     ' cleanup is still attempted.
