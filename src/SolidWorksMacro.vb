@@ -82,10 +82,10 @@ Public NotInheritable Class SolidWorksMacro
             End If
         End If
 
-        Dim bl As New Form1
-        bl.swApp = swApp
+        Dim builder As New Form1
+        builder.swApp = swApp
         ' ShowDialog blocks, so main returns only after the form is closed.
-        bl.ShowDialog()
+        builder.ShowDialog()
 
     End Sub
 
