@@ -162,8 +162,7 @@ Public NotInheritable Class SolidWorksMacro
     ''' or the value does not parse.
     ''' </summary>
     Private Function GetParentProcess(ByVal childProc As Process) As Process
-        Dim ID = childProc.Id
-        Dim WmiQueryString As String = "Select * from Win32_Process where ProcessID=" + ID.ToString
+        Dim WmiQueryString As String = "Select * from Win32_Process where ProcessID=" + childProc.Id.ToString
         Using Searcher As New ManagementObjectSearcher(New WqlObjectQuery(WmiQueryString))
             If Searcher Is Nothing Then
                 Return Nothing
